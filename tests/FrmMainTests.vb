@@ -113,4 +113,22 @@ Public Class FrmMainTests
         Exec(True, plain, "  ", output)
         Assert.False(File.Exists(output))
     End Sub
+
+    <Fact>
+    Public Sub Help_icon_hands_the_viewer_window_html_of_the_built_help_file()
+        Dim viewer = Path.Combine(dir, "viewer"), seen = Path.Combine(dir, "seen")
+        File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$1"" > '" & seen & ".tmp' && mv '" & seen & ".tmp' '" & seen & "'" & vbLf)
+        Process.Start("chmod", "+x " & viewer).WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        Using form As New EasyCrypt.frmMain()
+            form.Show()
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.lblHelp, {EventArgs.Empty})
+        End Using
+        For wait = 1 To 100
+            If File.Exists(seen) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal("./EasyCrypt.chm::/window.html", File.ReadAllText(seen).Trim())
+        Assert.Contains("/window.html", Encoding.ASCII.GetString(File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EasyCrypt.chm"))))
+    End Sub
 End Class
