@@ -31,24 +31,22 @@ Public Class frmMain
     Private Sub btnExec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExec.Click
         Try
             If rdoEncode.Checked Then
-                Call Encrypt()
-                MsgBox("暗号化完了", MsgBoxStyle.Information, "完了")
+                If Encrypt() Then MsgBox("暗号化完了", MsgBoxStyle.Information, "完了")
             ElseIf rdoDecode.Checked Then
-                Call Decrypt()
-                MsgBox("復号化完了", MsgBoxStyle.Information, "完了")
+                If Decrypt() Then MsgBox("復号化完了", MsgBoxStyle.Information, "完了")
             End If
         Catch ex As Exception
             MsgBox("実行エラー" & Chr(13) & Chr(10) & ex.Message, MsgBoxStyle.Exclamation, "エラー")
         End Try
     End Sub
 
-    Private Sub Encrypt()
+    Private Function Encrypt() As Boolean
         Dim targetPath As String = txtFile.Text
         Dim outputPath As String = String.Empty
 
-        If (Not System.IO.File.Exists(targetPath)) Then Exit Sub
-        If (sfdMain.ShowDialog() <> System.Windows.Forms.DialogResult.OK) Then Exit Sub
-        If (txtPass.Text.Trim().Equals(String.Empty)) Then Exit Sub
+        If (Not System.IO.File.Exists(targetPath)) Then Return False
+        If (sfdMain.ShowDialog() <> System.Windows.Forms.DialogResult.OK) Then Return False
+        If (txtPass.Text.Trim().Equals(String.Empty)) Then Return False
 
         outputPath = sfdMain.FileName
 
@@ -73,16 +71,17 @@ Public Class frmMain
             System.IO.File.WriteAllBytes(outputPath, outputBytes)
 
         End Using
+        Return True
 
-    End Sub
+    End Function
 
-    Private Sub Decrypt()
+    Private Function Decrypt() As Boolean
         Dim targetPath As String = txtFile.Text
         Dim outputPath As String = String.Empty
 
-        If (Not System.IO.File.Exists(targetPath)) Then Exit Sub
-        If (sfdMain.ShowDialog() <> System.Windows.Forms.DialogResult.OK) Then Exit Sub
-        If (txtPass.Text.Trim().Equals(String.Empty)) Then Exit Sub
+        If (Not System.IO.File.Exists(targetPath)) Then Return False
+        If (sfdMain.ShowDialog() <> System.Windows.Forms.DialogResult.OK) Then Return False
+        If (txtPass.Text.Trim().Equals(String.Empty)) Then Return False
 
         outputPath = sfdMain.FileName
 
@@ -109,11 +108,12 @@ Public Class frmMain
 
             Catch ex As Exception
                 MsgBox("復号化エラー", MsgBoxStyle.Exclamation, "エラー")
-                Exit Sub
+                Return False
             End Try
 
         End Using
-    End Sub
+        Return True
+    End Function
 
     Private Sub MakeKey(ByVal Pass As String, ByRef Key As Byte(), ByRef IV As Byte(), ByVal KeySz As Integer, ByVal BlockSz As Integer)
         Dim salt As Byte()

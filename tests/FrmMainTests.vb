@@ -103,14 +103,15 @@ Public Class FrmMainTests
     Public Sub Decrypt_with_a_wrong_password_shows_the_error_and_writes_nothing()
         Dim encrypted = Path.Combine(dir, "plain.enc"), output = Path.Combine(dir, "plain.dec")
         Exec(True, plain, "秘密の合言葉", encrypted)
-        Assert.Equal({"復号化エラー", "復号化完了"}, Exec(False, encrypted, "違う合言葉", output))
+        Assert.Equal({"復号化エラー"}, Exec(False, encrypted, "違う合言葉", output))
         Assert.False(File.Exists(output))
     End Sub
 
     <Fact>
-    Public Sub Empty_password_writes_nothing()
-        Dim output = Path.Combine(dir, "plain.enc")
-        Exec(True, plain, "  ", output)
+    Public Sub Empty_password_writes_nothing_and_reports_no_success()
+        Dim output = Path.Combine(dir, "plain.out")
+        Assert.Empty(Exec(True, plain, "  ", output))
+        Assert.Empty(Exec(False, plain, "  ", output))
         Assert.False(File.Exists(output))
     End Sub
 
