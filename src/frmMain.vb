@@ -96,13 +96,13 @@ Public Class frmMain
             Call MakeKey(txtPass.Text, Key, IV, aes.KeySize, aes.BlockSize)
 
             ' 復号オブジェクトを生成
-            Dim encryptor As ICryptoTransform = aes.CreateDecryptor(Key, IV)
+            Dim decryptor As ICryptoTransform = aes.CreateDecryptor(Key, IV)
 
             ' ファイルの内容をすべて読み込み、復号する
             Dim inputBytes As Byte() = System.IO.File.ReadAllBytes(targetPath)
 
             Try
-                outputBytes = encryptor.TransformFinalBlock(inputBytes, 0, inputBytes.Count())
+                outputBytes = decryptor.TransformFinalBlock(inputBytes, 0, inputBytes.Count())
                 ' 復号したデータを書込み
                 System.IO.File.WriteAllBytes(outputPath, outputBytes)
 
