@@ -120,10 +120,9 @@ Public Class frmMain
         salt = System.Text.UTF8Encoding.UTF8.GetBytes("中元日芽香")
 
         ' Rfc2898DeriveBytesオブジェクトを生成
-        Dim deriveBytes As Rfc2898DeriveBytes = Nothing
-        deriveBytes = New Rfc2898DeriveBytes(Pass, salt)
+        Dim deriveBytes As New Rfc2898DeriveBytes(Pass, salt)
         ' 反復処理回数のデフォルトは1000なので、必要ない
-        deriveBytes.IterationCount = CInt(1000)
+        deriveBytes.IterationCount = 1000
         ' 実行して、秘密鍵とベクトルを取得
         Key = deriveBytes.GetBytes(KeySz \ 8)
         IV = deriveBytes.GetBytes(BlockSz \ 8)
