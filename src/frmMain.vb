@@ -36,7 +36,7 @@ Public Class frmMain
                 If Decrypt() Then MsgBox("復号化完了", MsgBoxStyle.Information, "完了")
             End If
         Catch ex As Exception
-            MsgBox("実行エラー" & Chr(13) & Chr(10) & ex.Message, MsgBoxStyle.Exclamation, "エラー")
+            MsgBox("実行エラー" & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "エラー")
         End Try
     End Sub
 
